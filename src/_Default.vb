@@ -1,0 +1,11 @@
+' Runs the pages' SQL on the database that ServerLogin chose and keeps the result
+Public Class _Default
+    Public sqlSTR As String
+    Public sqlDT As DataTable
+
+    Public Sub ExecuteSQLQuery(sqlSTR As String)
+        sqlDT = New DataTable
+        Dim adapter As New OleDbDataAdapter(sqlSTR, New OleDbConnection(HttpUtility.UrlDecode(ModCon.cookie_serverConnection.Value)))
+        adapter.Fill(sqlDT)
+    End Sub
+End Class
