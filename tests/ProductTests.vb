@@ -34,6 +34,22 @@ Public Class ProductTests
     End Sub
 
     <Fact>
+    Public Sub PrintShowsTheAskedNumberOfLabelsOfTheBarcode()
+        Dim browser As Browser = LoggedIn().Open("ProductDetail.aspx?param=10?100?").Click("btn_print", ("txt_barcodeQuantity", "3"))
+
+        Dim labels = Regex.Matches(browser.Page, "<img src=""data:image/svg\+xml;base64,([^""]+)""")
+        Assert.Equal(3, labels.Count)
+        For Each label As Match In labels
+            Dim svg As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(label.Groups(1).Value))
+            Dim bars As New ZXing.Common.BitArray(CInt(Regex.Match(svg, "viewBox=""0 0 (\d+)").Groups(1).Value))
+            For Each bar As Match In Regex.Matches(svg, "<rect x=""(\d+)"" y=""0"" width=""(\d+)""")
+                bars.setRange(CInt(bar.Groups(1).Value), CInt(bar.Groups(1).Value) + CInt(bar.Groups(2).Value))
+            Next
+            Assert.Equal("4800001", New ZXing.OneD.Code128Reader().decodeRow(0, bars, Nothing).Text)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub StockSearchSumsTheQuantityAndShowsOneLotALine()
         Dim browser As Browser = LoggedIn().Open("StockMonitoring.aspx").PostBack("txt_search", "", ("txt_search", "paracetamol"))
 
