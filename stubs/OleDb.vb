@@ -46,11 +46,11 @@ Namespace Global.System.Data.OleDb
                 Throw New InvalidOperationException("SQL Server does not exist or access denied: '" & Convert.ToString(server) & "'")
             End If
             Dim catalog As String = settings("Initial Catalog")
-            Dim folder As String = If(Environment.GetEnvironmentVariable("SQLSERVER_STANDIN_DATA"), IO.Path.Combine(Web.HttpRuntime.AppDomainAppPath, "App_Data"))
-            Dim file As String = IO.Path.Combine(folder, catalog & ".db")
+            Dim appData As String = IO.Path.Combine(Web.HttpRuntime.AppDomainAppPath, "App_Data")
+            Dim file As String = IO.Path.Combine(If(Environment.GetEnvironmentVariable("SQLSERVER_STANDIN_DATA"), appData), catalog & ".db")
             SyncLock creating
                 If Not IO.File.Exists(file) Then
-                    Dim schema As String = IO.File.ReadAllText(IO.Path.Combine(Web.HttpRuntime.AppDomainAppPath, "App_Data", catalog & ".sql"))
+                    Dim schema As String = IO.File.ReadAllText(IO.Path.Combine(appData, catalog & ".sql"))
                     Using sqlite As New SqliteConnection("Data Source=" & file)
                         sqlite.Open()
                         Using command As New SqliteCommand(schema, sqlite)
