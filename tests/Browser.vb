@@ -21,7 +21,7 @@ Public Class Browser
 
     ' Raises a control's postback, as its script does
     Public Function PostBack(target As String, argument As String, ParamArray fields() As (String, Object)) As Browser
-        Return Post(fields.Concat({("__EVENTTARGET", CObj("ctl00$MainContent$" & target)), ("__EVENTARGUMENT", argument)}).ToArray())
+        Return Post(fields.Concat({("__EVENTTARGET", CObj(Content & target)), ("__EVENTARGUMENT", argument)}).ToArray())
     End Function
 
     ' Posts the form with its inputs changed by the fields: content control IDs, or hidden names; a Byte() is a file
