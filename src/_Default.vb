@@ -5,7 +5,7 @@ Public Class _Default
 
     Public Sub ExecuteSQLQuery(sqlSTR As String)
         sqlDT = New DataTable
-        Dim adapter As New OleDbDataAdapter(sqlSTR, New OleDbConnection(HttpUtility.UrlDecode(ModCon.cookie_serverConnection.Value)))
+        Dim adapter As New OleDbDataAdapter(sqlSTR, New OleDbConnection(Text.Encoding.UTF8.GetString(Security.MachineKey.Unprotect(HttpServerUtility.UrlTokenDecode(ModCon.cookie_serverConnection.Value)))))
         adapter.Fill(sqlDT)
     End Sub
 End Class

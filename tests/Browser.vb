@@ -2,7 +2,8 @@
 ' browser posts it (every input as it stands, the clicked button or __EVENTTARGET, files)
 Public Class Browser
     Private Const Content As String = "ctl00$MainContent$"
-    Private ReadOnly client As New HttpClient With {.BaseAddress = New Uri(Environment.GetEnvironmentVariable("SITE_URL"))}
+    Private ReadOnly cookies As New Net.CookieContainer
+    Private ReadOnly client As New HttpClient(New HttpClientHandler With {.CookieContainer = cookies}) With {.BaseAddress = New Uri(Environment.GetEnvironmentVariable("SITE_URL"))}
     Public Property Page As String
     Public Property Address As Uri
 
@@ -48,6 +49,10 @@ Public Class Browser
         Assert.True(response.IsSuccessStatusCode, Page)
         Address = response.RequestMessage.RequestUri
         Return Me
+    End Function
+
+    Public Function Cookie(name As String) As String
+        Return cookies.GetCookies(client.BaseAddress)(name).Value
     End Function
 
     ' The text of a content element, the value of a content input

@@ -4,6 +4,7 @@ Public Class ServerLoginTests
         Dim browser As Browser = New Browser().Open("ServerLogin.aspx").Click("btn_login", ("txt_serverName", "localhost"))
 
         Assert.Equal("/Default.aspx", browser.Address.AbsolutePath)
+        Assert.DoesNotContain("YOUR_PASSWORD", browser.Cookie("serverConnection"))
         Assert.Contains("Server: localhost | Version: 2023.02.02", browser.Page)
         For Each page In {"Default", "ServerLogin", "ProductListing", "StockMonitoring", "OrderMonitoring", "PhysicalCount"}
             Assert.Contains("href=""" & page & ".aspx""", browser.Page)
