@@ -128,7 +128,7 @@ Public Class PhysicalCountEdit
         ' Script alert message
         '----------------------
         msg = "Physical Count Record has been Updated!"
-        ClientScript.RegisterClientScriptBlock(Me.GetType(), "Alert", "<script type = 'text/javascript'>window.onload=new function(){setTimeout(""alert('" & msg & "');window.location='PhysicalCountDetail.aspx?param=" & param_physicalCountId & "';"", 1000)};</script>")
+        ClientScript.RegisterClientScriptBlock(Me.GetType(), "Alert", "<script type = 'text/javascript'>window.onload=new function(){setTimeout(""alert('" & msg & "');window.location='PhysicalCountDetail.aspx?param=" & HttpUtility.UrlEncode(param_physicalCountId) & "';"", 1000)};</script>")
 
     End Sub
 
