@@ -66,7 +66,7 @@ Public Class ProductListing
 
         Dim rowIndex As Int32 = Convert.ToInt32(e.CommandArgument)
 
-        i.sqlstr = "select top 1 item_id from tbl_category_item_file where catg_id= '" & Replace(grdview.Rows(rowIndex).Cells(1).Text, "'", "''") & "' and item_name = '" & Replace(grdview.Rows(rowIndex).Cells(3).Text, "'", "''") & "'"
+        i.sqlstr = "select top 1 item_id from tbl_category_item_file where catg_id= '" & Replace(grdview.Rows(rowIndex).Cells(1).Text, "'", "''") & "' and replace(Replace(Item_Name,'$.$',''''),'$..$',',') = '" & Replace(HttpUtility.HtmlDecode(grdview.Rows(rowIndex).Cells(3).Text), "'", "''") & "'"
         i.ExecuteSQLQuery(i.sqlSTR)
 
         itemId = Convert.ToString(i.sqldt.Rows(0)("item_id"))

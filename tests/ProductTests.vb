@@ -9,6 +9,10 @@ Public Class ProductTests
         Assert.Equal({"Acme", "Paracetamol 500mg", "LOT-A1, LOT-A2", "03/2027, 05/2028", "100.00", "120.00", "150.50", "110.00"},
                      {"lbl_brandname", "lbl_productname", "lbl_lotnumber", "lbl_expdate", "lbl_sp", "lbl_dp", "lbl_rp", "lbl_gp"}.Select(AddressOf browser.Text))
         Assert.Equal("4800001", browser.Input("txt_barcode"))
+
+        ' shown as "Mom's Ferrous &amp; Folic"
+        browser.Open("ProductListing.aspx").PostBack("txt_search", "", ("txt_search", "ferrous")).PostBack("grdview", "Select$0")
+        Assert.Equal("/ProductDetail.aspx?param=10?150?", browser.Address.PathAndQuery)
     End Sub
 
     <Fact>

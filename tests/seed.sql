@@ -10,7 +10,8 @@ INSERT INTO TBL_Category_Item_File VALUES
     (120, 10, 'Cetirizine 10mg', 'LOT-C1', '2027-02-28', '4800120', 'Tablet', 'Box', 30, 35, 40, 32),
     (130, 10, 'Loratadine 10mg', 'LOT-L1', '2027-02-28', '4800130', 'Tablet', 'Box', 30, 35, 40, 32),
     (140, 10, 'Ibuprofen 200mg', 'LOT-I1', '2027-04-30', '4800140', 'Tablet', 'Box', 60, 70, 80, 65),
-    (141, 10, 'Mefenamic Acid 500mg', 'LOT-F1', '2027-04-30', '4800141', 'Capsule', 'Box', 60, 70, 80, 65);
+    (141, 10, 'Mefenamic Acid 500mg', 'LOT-F1', '2027-04-30', '4800141', 'Capsule', 'Box', 60, 70, 80, 65),
+    (150, 10, 'Mom$.$s Ferrous & Folic', 'LOT-F2', '2027-04-30', '4800150', 'Tablet', 'Box', 60, 70, 80, 65);
 INSERT INTO TBL_Stocks_Balances VALUES (100, 5), (101, 7), (102, 3);
 INSERT INTO TBL_Orders VALUES
     (5001, '2026-12-01', 'Mercy Hospital', '1 Main St', 'PO-77 net 30', 12345.5, 'Sale', 'Delivered', 'OR-123', 'jdoe'),
