@@ -106,6 +106,8 @@ Public Class ProductDetail
                 End If
             Catch ex As Exception
                 Response.Write("Error occured: " & ex.Message.ToString())
+                ' The page shows the error instead of going back to the list
+                Return
             Finally
                 imagePath = String.Empty
                 If bitMap IsNot Nothing Then
@@ -139,16 +141,18 @@ Public Class ProductDetail
         intWidth = bmpImage.Width
         intHeight = bmpImage.Height
         dblRatio = bmpImage.Width / bmpImage.Height
-        ' The ratio is Double. Portrait or square images are capped by width and landscape ones by
-        ' height. For example, 1000x2000 becomes 710x1420, and 2000x1000 becomes 1260x630.
-        If dblRatio <= 1 AndAlso bmpImage.Width > maxWidth Then
-            intWidth = maxWidth
-            intHeight = intWidth / dblRatio
-        ElseIf dblRatio > 1 AndAlso bmpImage.Height > maxHeight Then
+        ' The ratio is Double. Images taller in shape than the bounds are capped by height and wider ones
+        ' by width. For example, 1000x2000 becomes 315x630, and 2000x1000 becomes 710x355.
+        If dblRatio <= maxWidth / maxHeight AndAlso bmpImage.Height > maxHeight Then
             intHeight = maxHeight
             intWidth = intHeight * dblRatio
+        ElseIf dblRatio > maxWidth / maxHeight AndAlso bmpImage.Width > maxWidth Then
+            intWidth = maxWidth
+            intHeight = intWidth / dblRatio
         End If
-        Return New System.Drawing.Bitmap(bmpImage, intWidth, intHeight)
+        Dim resized As New System.Drawing.Bitmap(bmpImage, intWidth, intHeight)
+        bmpImage.Dispose()
+        Return resized
     End Function
 
     Protected Sub btn_print_Click(sender As Object, e As EventArgs) Handles btn_print.Click

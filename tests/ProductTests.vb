@@ -34,7 +34,7 @@ Public Class ProductTests
 
         Dim jpeg As Byte() = browser.Download("/Product_Images/" & barcode & ".jpg")
         Dim frame As Integer = Enumerable.Range(0, jpeg.Length - 1).First(Function(i) jpeg(i) = &HFF AndAlso jpeg(i + 1) = &HC0)
-        Assert.Equal((1260, 630), (jpeg(frame + 7) * 256 + jpeg(frame + 8), jpeg(frame + 5) * 256 + jpeg(frame + 6)))
+        Assert.Equal((710, 355), (jpeg(frame + 7) * 256 + jpeg(frame + 8), jpeg(frame + 5) * 256 + jpeg(frame + 6)))
     End Sub
 
     <Fact>
