@@ -129,30 +129,41 @@ Namespace Global.System.Data.OleDb
         End Function
     End Class
 
-    <SqliteFunction(Name:="MONTH", Arguments:=1, FuncType:=FunctionType.Scalar)>
-    Public Class SqlMonth
+    ' MONTH(date), DAY(date) and YEAR(date): the part of a date held as text
+    Public MustInherit Class SqlDatePart
         Inherits SqliteFunction
 
+        Protected MustOverride Function Part(value As Date) As Integer
+
         Public Overrides Function Invoke(args() As Object) As Object
-            Return If(IsDBNull(args(0)), DBNull.Value, CObj(Date.Parse(args(0), Globalization.CultureInfo.InvariantCulture).Month))
+            Return If(IsDBNull(args(0)), DBNull.Value, CObj(Part(Date.Parse(args(0), Globalization.CultureInfo.InvariantCulture))))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="MONTH", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Public Class SqlMonth
+        Inherits SqlDatePart
+
+        Protected Overrides Function Part(value As Date) As Integer
+            Return value.Month
         End Function
     End Class
 
     <SqliteFunction(Name:="DAY", Arguments:=1, FuncType:=FunctionType.Scalar)>
     Public Class SqlDay
-        Inherits SqliteFunction
+        Inherits SqlDatePart
 
-        Public Overrides Function Invoke(args() As Object) As Object
-            Return If(IsDBNull(args(0)), DBNull.Value, CObj(Date.Parse(args(0), Globalization.CultureInfo.InvariantCulture).Day))
+        Protected Overrides Function Part(value As Date) As Integer
+            Return value.Day
         End Function
     End Class
 
     <SqliteFunction(Name:="YEAR", Arguments:=1, FuncType:=FunctionType.Scalar)>
     Public Class SqlYear
-        Inherits SqliteFunction
+        Inherits SqlDatePart
 
-        Public Overrides Function Invoke(args() As Object) As Object
-            Return If(IsDBNull(args(0)), DBNull.Value, CObj(Date.Parse(args(0), Globalization.CultureInfo.InvariantCulture).Year))
+        Protected Overrides Function Part(value As Date) As Integer
+            Return value.Year
         End Function
     End Class
 End Namespace
