@@ -3,7 +3,7 @@ Imports System.Web.ModelBinding
 Imports System.Web.UI.WebControls
 Public Class PhysicalCountDetail
     Inherits System.Web.UI.Page
-    Dim controller As Object = New _Default
+    Dim ObjBackend As Object = New _Default
     Protected param As String
     Protected param_searchText
     Protected param_physCountId
@@ -12,14 +12,14 @@ Public Class PhysicalCountDetail
         param = Request.QueryString("param").ToString
         param_physCountId = Split(param, "?")(0)
 
-        controller.sqlstr = "select top 1 P_Details from tbl_physical_count where P_ID =" & Val(param_physCountId)
-        controller.ExecuteSQLQuery(controller.sqlSTR)
+        ObjBackend.sqlstr = "select top 1 P_Details from tbl_physical_count where P_ID =" & Val(param_physCountId)
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
-        physcount_name.Text = Convert.ToString(controller.sqldt.Rows(0)("P_Details"))
+        physcount_name.Text = Convert.ToString(ObjBackend.sqldt.Rows(0)("P_Details"))
 
         If Session("PhysicalCountDetail_Redirect") Then
             Dim searchText As String = Replace(Convert.ToString(Session("searchedText")), "'", "''")
-            controller.sqlSTR = "SELECT TBL_Category_Item_File.Item_Id as 'ID', CONCAT(TBL_Category_Item_File.ITEM_NAME, ' ', TBL_CATEGORY_FILE.CATG_NAME) as 'Product Name', " &
+            ObjBackend.sqlSTR = "SELECT TBL_Category_Item_File.Item_Id as 'ID', CONCAT(TBL_Category_Item_File.ITEM_NAME, ' ', TBL_CATEGORY_FILE.CATG_NAME) as 'Product Name', " &
                                 "CASE WHEN left(TBL_category_item_file.Item_Description, 4) = 'WELVATRA' then '' ELSE TBL_category_item_file.Item_Description end as 'Lot No.', " &
                     "REPLACE(Format(TBL_Category_Item_File.Item_Exp_Date, 'MM/yyyy'), '01/2040', '-') as 'Exp. Date', CONCAT(Total_QTY, ' ', TBL_Category_Item_File.item_packaging) as 'Sys. Count',  " &
                     "CONCAT(P_Counts, ' ', TBL_Category_Item_File.item_packaging)  as 'Phys. Count', P_Remarks as 'Counted?'  " &
@@ -28,11 +28,11 @@ Public Class PhysicalCountDetail
                         " and (CONCAT(TBL_Category_Item_File.ITEM_NAME, ' ', TBL_CATEGORY_FILE.CATG_NAME) LIKE '%" & searchText & "%' OR TBL_Category_Item_File.Item_Description LIKE '%" & searchText & "%' or " &
                                           " CAST(TBL_Category_Item_File.Item_Barcode as varchar) = '" & searchText & "')" &
                 " ORDER BY TBL_CATEGORY_FILE.Group_ID, TBL_Category_Item_File.Item_Name, TBL_Category_File.Catg_Name"
-            controller.ExecuteSQLQuery(controller.sqlSTR)
+            ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
             txt_search.Attributes.Add("value", Session("searchedText"))
 
-            grdview.DataSource = controller.sqlDT
+            grdview.DataSource = ObjBackend.sqlDT
             grdview.DataBind()
 
             Session("PhysicalCountDetail_Redirect") = False
@@ -51,7 +51,7 @@ Public Class PhysicalCountDetail
         Session("searchedText") = txt_search.Text
 
         Dim searchText As String = Replace(txt_search.Text, "'", "''")
-        controller.sqlSTR = "SELECT TBL_Category_Item_File.Item_Id as 'ID', CONCAT(TBL_Category_Item_File.ITEM_NAME, ' ', TBL_CATEGORY_FILE.CATG_NAME) as 'Product Name', " &
+        ObjBackend.sqlSTR = "SELECT TBL_Category_Item_File.Item_Id as 'ID', CONCAT(TBL_Category_Item_File.ITEM_NAME, ' ', TBL_CATEGORY_FILE.CATG_NAME) as 'Product Name', " &
                             "CASE WHEN left(TBL_category_item_file.Item_Description, 4) = 'WELVATRA' then '' ELSE TBL_category_item_file.Item_Description end as 'Lot No.', " &
                     "REPLACE(Format(TBL_Category_Item_File.Item_Exp_Date, 'MM/yyyy'), '01/2040', '-') as 'Exp. Date', CONCAT(Total_QTY, ' ', TBL_Category_Item_File.item_packaging) as 'Sys. Count',  " &
                     "CONCAT(P_Counts, ' ', TBL_Category_Item_File.item_packaging)  as 'Phys. Count', P_Remarks as 'Counted?'  " &
@@ -60,9 +60,9 @@ Public Class PhysicalCountDetail
                         " and (CONCAT(TBL_Category_Item_File.ITEM_NAME, ' ', TBL_CATEGORY_FILE.CATG_NAME) LIKE '%" & searchText & "%' OR TBL_Category_Item_File.Item_Description LIKE '%" & searchText & "%' OR " &
                                           " CAST(TBL_Category_Item_File.Item_Barcode as varchar) = '" & searchText & "')" &
                 " ORDER BY TBL_CATEGORY_FILE.Group_ID, TBL_Category_Item_File.Item_Name, TBL_Category_File.Catg_Name"
-        controller.ExecuteSQLQuery(controller.sqlSTR)
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
-        grdview.DataSource = controller.sqlDT
+        grdview.DataSource = ObjBackend.sqlDT
         grdview.DataBind()
     End Sub
 

@@ -10,7 +10,7 @@ Public Class PhysicalCountEdit
     '----------
     ' Pointers
     '----------
-    Dim o As Object = New _Default
+    Dim ObjBackend As Object = New _Default
 
     '--------------
     ' Passed Value
@@ -31,7 +31,7 @@ Public Class PhysicalCountEdit
         '--------------------------------------
         ' Gather record to display to TEXTBOXES
         '--------------------------------------
-        o.sqlSTR = "SELECT TBL_Category_Item_File.Catg_id as 'Brand_ID', TBL_Category_Item_File.Item_Id as 'ID', TBL_Category_Item_File.ITEM_NAME as 'Product Name', TBL_Category_File.Catg_Name as 'Brand_Name', " _
+        ObjBackend.sqlSTR = "SELECT TBL_Category_Item_File.Catg_id as 'Brand_ID', TBL_Category_Item_File.Item_Id as 'ID', TBL_Category_Item_File.ITEM_NAME as 'Product Name', TBL_Category_File.Catg_Name as 'Brand_Name', " _
                  & "CASE " _
                  & "WHEN " _
                  & "left(TBL_Category_Item_File.Item_Description, 4) = 'WELVATRA' then '-' " _
@@ -50,21 +50,21 @@ Public Class PhysicalCountEdit
                  & " INNER JOIN TBL_CATEGORY_FILE ON TBL_CATEGORY_FILE.Catg_ID = TBL_Category_Item_File.Catg_ID" _
                  & " WHERE P_ID ='" & Replace(param_physicalCountId, "'", "''") & "' and TBL_Category_Item_File.Item_Id = '" & Replace(param_itemId, "'", "''") & "' Order by TBL_Category_Item_File.Item_Name"
 
-        o.ExecuteSQLQuery(o.sqlSTR)
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
-        lbl_itemNo.Text = Convert.ToString(o.sqldt.Rows(0).Item("ID"))
-        lbl_brandid.Text = Convert.ToString(o.sqldt.Rows(0).Item("Brand_ID"))
-        lbl_brand.Text = Convert.ToString(o.sqldt.Rows(0).Item("Brand_Name"))
-        lbl_productName.Text = Convert.ToString(o.sqldt.Rows(0).Item("Product Name"))
-        lbl_lotno.Text = Convert.ToString(o.sqldt.Rows(0).Item("Lot No."))
-        lbl_expdate.Text = Convert.ToString(o.sqldt.Rows(0).Item("Exp. Date"))
+        lbl_itemNo.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("ID"))
+        lbl_brandid.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Brand_ID"))
+        lbl_brand.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Brand_Name"))
+        lbl_productName.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Product Name"))
+        lbl_lotno.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Lot No."))
+        lbl_expdate.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Exp. Date"))
 
-        lbl_systemCount.Text = Convert.ToString(o.sqldt.Rows(0).Item("Sys. Count"))
-        lbl_packaging.Text = Convert.ToString(o.sqldt.Rows(0).Item("Packaging"))
+        lbl_systemCount.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Sys. Count"))
+        lbl_packaging.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Packaging"))
 
-        txt_physicalCount.Attributes.Add("value", Convert.ToString(o.sqldt.Rows(0).Item("Phys. Count")))
+        txt_physicalCount.Attributes.Add("value", Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Phys. Count")))
 
-        txt_barcode.Attributes.Add("value", Convert.ToString(o.sqldt.Rows(0).Item("Barcode")))
+        txt_barcode.Attributes.Add("value", Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Barcode")))
 
 
         'cancel button
@@ -72,9 +72,9 @@ Public Class PhysicalCountEdit
         A3.Attributes.Add("href", "PhysicalCountDetail.aspx?param=" & param_physicalCountId)
 
         'Image
-        product_img.ImageUrl = "/Product_Images/" & Convert.ToString(o.sqldt.Rows(0).Item("Barcode")) & ".jpg"
+        product_img.ImageUrl = "/Product_Images/" & Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Barcode")) & ".jpg"
 
-        If Convert.ToString(o.sqldt.Rows(0).Item("Barcode")) = "0" Then
+        If Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Barcode")) = "0" Then
             tr_picture.Attributes.Add("style", "display:none")
         End If
 
@@ -96,15 +96,15 @@ Public Class PhysicalCountEdit
         '-----------------------------------------------
         ' Update item record to TBL_Category_Item_File
         '-----------------------------------------------
-        o.sqlSTR = "UPDATE TBL_CATEGORY_ITEM_FILE set Item_BarCode ='" & Replace(txt_barcode.Text, "'", "''") & "'" _
+        ObjBackend.sqlSTR = "UPDATE TBL_CATEGORY_ITEM_FILE set Item_BarCode ='" & Replace(txt_barcode.Text, "'", "''") & "'" _
                  & " where Item_Name = '" & Replace(lbl_productName.Text, "'", "''") & "' and Catg_ID =" & lbl_brandid.Text
 
-        o.ExecuteSQLQuery(o.sqlSTR)
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
-        o.sqlSTR = "UPDATE TBL_Physical_Count_Details set P_Counts ='" & Replace(txt_physicalCount.Text, "'", "''") & "', " _
+        ObjBackend.sqlSTR = "UPDATE TBL_Physical_Count_Details set P_Counts ='" & Replace(txt_physicalCount.Text, "'", "''") & "', " _
                    & "P_Remarks = 'YES' where P_ID ='" & Replace(param_physicalCountId, "'", "''") & "' and Item_Id = '" & Replace(param_itemId, "'", "''") & "'"
 
-        o.ExecuteSQLQuery(o.sqlSTR)
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
         If fileupload_productImg.HasFile Then
             Dim imageFolder As String = System.IO.Path.GetFullPath(Server.MapPath("/Product_Images/"))
@@ -156,10 +156,10 @@ Public Class PhysicalCountEdit
         '-----------------------------------------------
         ' Update item record to TBL_Category_Item_File
         '-----------------------------------------------
-        o.sqlSTR = "UPDATE TBL_CATEGORY_ITEM_FILE set Item_BarCode ='" & Replace(txt_barcode.Text, "'", "''") & "'" _
+        ObjBackend.sqlSTR = "UPDATE TBL_CATEGORY_ITEM_FILE set Item_BarCode ='" & Replace(txt_barcode.Text, "'", "''") & "'" _
                  & " where Item_Name = '" & Replace(lbl_productName.Text, "'", "''") & "' and Catg_ID =" & lbl_brandid.Text
 
-        o.ExecuteSQLQuery(o.sqlSTR)
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
     End Sub
 

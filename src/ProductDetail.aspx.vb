@@ -1,6 +1,6 @@
 Public Class ProductDetail
     Inherits System.Web.UI.Page
-    Dim h As Object = New _Default()
+    Dim ObjBackend As Object = New _Default()
 
     Private Shared prevPage As String = String.Empty
     Dim param As String
@@ -17,15 +17,15 @@ Public Class ProductDetail
         param2 = Split(param, "?")(1)
         Dim ProductName As String
 
-        h.sqlstr = "select item_name from tbl_category_item_file where item_id = '" & SqlText(param2) & "'"
-        h.ExecuteSQLQuery(h.sqlSTR)
+        ObjBackend.sqlstr = "select item_name from tbl_category_item_file where item_id = '" & SqlText(param2) & "'"
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
         ' Rows(0) throws when no item has this id.
-        ProductName = Convert.ToString(h.sqldt.Rows(0).Item("item_name"))
+        ProductName = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("item_name"))
 
         ' Groups every item row sharing this category and name into one row. Lot numbers and
         ' expiry dates are joined with ", ", and the other columns take their maximum.
-        h.sqlstr = "Select MAX(Catg_Name) as 'Brand Name', " & _
+        ObjBackend.sqlstr = "Select MAX(Catg_Name) as 'Brand Name', " & _
                    "Item_Name as 'Product Name', " & _
                    "STRING_AGG(Item_Description, ', ') as 'Lot Number(s)', " & _
                    " max(Item_Barcode) as 'Barcode', " & _
@@ -39,19 +39,19 @@ Public Class ProductDetail
                    "from TBL_Category_Item_File INNER JOIN TBL_Category_File on TBL_Category_File.Catg_ID = TBL_Category_Item_File.Catg_ID " & _
                    "where TBL_Category_Item_File.Catg_ID = " & SqlNumber(param1) & " and Item_name = '" & SqlText(ProductName) & "' Group by Item_Name"
 
-        h.ExecuteSQLQuery(h.sqlSTR)
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
-        lbl_brandname.Text = Convert.ToString(h.sqldt.Rows(0).Item("Brand Name"))
-        lbl_productname.Text = Convert.ToString(h.sqldt.Rows(0).Item("Product Name"))
-        lbl_lotnumber.Text = Convert.ToString(h.sqldt.Rows(0).Item("Lot Number(s)"))
+        lbl_brandname.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Brand Name"))
+        lbl_productname.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Product Name"))
+        lbl_lotnumber.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Lot Number(s)"))
 
-        lbl_preparation.Text = Convert.ToString(h.sqldt.Rows(0).Item("Preparation"))
-        lbl_packaging.Text = Convert.ToString(h.sqldt.Rows(0).Item("Packaging"))
-        lbl_expdate.Text = Convert.ToString(h.sqldt.Rows(0).Item("Exp Date(s)"))
-        lbl_sp.Text = FormatNumber(Convert.ToDouble(h.sqldt.Rows(0).Item("Special Price")), 2)
-        lbl_dp.Text = FormatNumber(Convert.ToDouble(h.sqldt.Rows(0).Item("Distribution Price")), 2)
-        lbl_rp.Text = FormatNumber(Convert.ToDouble(h.sqldt.Rows(0).Item("Retail Price")), 2)
-        lbl_gp.Text = FormatNumber(Convert.ToDouble(h.sqldt.Rows(0).Item("Government Price")), 2)
+        lbl_preparation.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Preparation"))
+        lbl_packaging.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Packaging"))
+        lbl_expdate.Text = Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Exp Date(s)"))
+        lbl_sp.Text = FormatNumber(Convert.ToDouble(ObjBackend.sqldt.Rows(0).Item("Special Price")), 2)
+        lbl_dp.Text = FormatNumber(Convert.ToDouble(ObjBackend.sqldt.Rows(0).Item("Distribution Price")), 2)
+        lbl_rp.Text = FormatNumber(Convert.ToDouble(ObjBackend.sqldt.Rows(0).Item("Retail Price")), 2)
+        lbl_gp.Text = FormatNumber(Convert.ToDouble(ObjBackend.sqldt.Rows(0).Item("Government Price")), 2)
 
         ' Only an exact single date matches. A joined value such as "01/2040, 03/2025" is shown as
         ' it is.
@@ -64,12 +64,12 @@ Public Class ProductDetail
         End If
 
         ' Retain the Barcode value on textbox
-        txt_barcode.Attributes.Add("value", Convert.ToString(h.sqldt.Rows(0).Item("Barcode")))
+        txt_barcode.Attributes.Add("value", Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Barcode")))
 
-        product_img.ImageUrl = "/Product_Images/" & Convert.ToString(h.sqldt.Rows(0).Item("Barcode")) & ".jpg"
+        product_img.ImageUrl = "/Product_Images/" & Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Barcode")) & ".jpg"
 
         ' A barcode of "0" hides the picture row, since the image file is named after the barcode.
-        If Convert.ToString(h.sqldt.Rows(0).Item("Barcode")) = "0" Then
+        If Convert.ToString(ObjBackend.sqldt.Rows(0).Item("Barcode")) = "0" Then
             tr_picture.Attributes.Add("style", "display:none")
         End If
     End Sub
@@ -82,8 +82,8 @@ Public Class ProductDetail
         End If
         ' Page_Load has already run on this postback, so param1 and the product name label are
         ' filled. Every row grouped on the page gets the same barcode.
-        h.sqlSTR = "UPDATE TBL_CATEGORY_ITEM_FILE set Item_BarCode ='" & SqlText(txt_barcode.Text) & "' where Item_Name = '" & SqlText(lbl_productname.Text) & "' and Catg_ID =" & SqlNumber(param1)
-        h.ExecuteSQLQuery(h.sqlSTR)
+        ObjBackend.sqlSTR = "UPDATE TBL_CATEGORY_ITEM_FILE set Item_BarCode ='" & SqlText(txt_barcode.Text) & "' where Item_Name = '" & SqlText(lbl_productname.Text) & "' and Catg_ID =" & SqlNumber(param1)
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
         Session("ProductListing_Redirect") = True
         Dim msg As String = "Product Detail Record has been Updated!"

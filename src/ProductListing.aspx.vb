@@ -2,7 +2,7 @@ Imports System.Web.UI.WebControls
 
 Public Class ProductListing
     Inherits System.Web.UI.Page
-    Dim i = New _Default()
+    Dim ObjBackend = New _Default()
     Private param As String
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -14,7 +14,7 @@ Public Class ProductListing
 
             Dim searchText As String = Replace(CStr(Session("searchedText")), "'", "''")
 
-            i.sqlSTR = "SELECT max(TBL_Category_File.Catg_ID) as 'Brand ID', Catg_Name AS 'Brand' , max(replace(Replace(Item_Name,'$.$',''''),'$..$',',')) as 'Product Name' " _
+            ObjBackend.sqlSTR = "SELECT max(TBL_Category_File.Catg_ID) as 'Brand ID', Catg_Name AS 'Brand' , max(replace(Replace(Item_Name,'$.$',''''),'$..$',',')) as 'Product Name' " _
                     & " FROM TBL_Category_Item_File " _
                     & " INNER JOIN TBL_Category_File ON TBL_Category_Item_File.Catg_ID = TBL_Category_File.Catg_ID " _
                     & " INNER JOIN TBL_Group ON TBL_Category_File.Group_ID = TBL_Group.Group_ID " _
@@ -23,10 +23,10 @@ Public Class ProductListing
                     & " CAST(TBL_Category_Item_File.Item_Barcode as varchar) = '" & searchText & "'" _
                     & " GROUP BY Catg_Name, Item_Name "
 
-            i.ExecuteSQLQuery(i.sqlSTR)
+            ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
             txt_search.Attributes.Add("value", Session("searchedText"))
 
-            grdview.DataSource = i.sqlDT
+            grdview.DataSource = ObjBackend.sqlDT
 
             grdview.DataBind()
 
@@ -44,7 +44,7 @@ Public Class ProductListing
 
         Dim searchText As String = Replace(txt_search.Text, "'", "''")
 
-        i.sqlSTR = "SELECT max(TBL_Category_File.Catg_ID) as 'Brand ID', Catg_Name AS 'Brand' , max(replace(Replace(Item_Name,'$.$',''''),'$..$',',')) as 'Product Name' " _
+        ObjBackend.sqlSTR = "SELECT max(TBL_Category_File.Catg_ID) as 'Brand ID', Catg_Name AS 'Brand' , max(replace(Replace(Item_Name,'$.$',''''),'$..$',',')) as 'Product Name' " _
                     & " FROM TBL_Category_Item_File " _
                     & " INNER JOIN TBL_Category_File ON TBL_Category_Item_File.Catg_ID = TBL_Category_File.Catg_ID " _
                     & " INNER JOIN TBL_Group ON TBL_Category_File.Group_ID = TBL_Group.Group_ID " _
@@ -52,9 +52,9 @@ Public Class ProductListing
                     & " CAST(TBL_Category_Item_File.Item_Barcode as varchar) = '" & searchText & "'" _
                     & " GROUP BY Catg_Name, Item_Name "
 
-        i.ExecuteSQLQuery(i.sqlSTR)
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
-        grdview.DataSource = i.sqlDT
+        grdview.DataSource = ObjBackend.sqlDT
 
         grdview.DataBind()
 
@@ -66,10 +66,10 @@ Public Class ProductListing
 
         Dim rowIndex As Int32 = Convert.ToInt32(e.CommandArgument)
 
-        i.sqlstr = "select top 1 item_id from tbl_category_item_file where catg_id= '" & Replace(grdview.Rows(rowIndex).Cells(1).Text, "'", "''") & "' and replace(Replace(Item_Name,'$.$',''''),'$..$',',') = '" & Replace(HttpUtility.HtmlDecode(grdview.Rows(rowIndex).Cells(3).Text), "'", "''") & "'"
-        i.ExecuteSQLQuery(i.sqlSTR)
+        ObjBackend.sqlstr = "select top 1 item_id from tbl_category_item_file where catg_id= '" & Replace(grdview.Rows(rowIndex).Cells(1).Text, "'", "''") & "' and replace(Replace(Item_Name,'$.$',''''),'$..$',',') = '" & Replace(HttpUtility.HtmlDecode(grdview.Rows(rowIndex).Cells(3).Text), "'", "''") & "'"
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
-        itemId = Convert.ToString(i.sqldt.Rows(0)("item_id"))
+        itemId = Convert.ToString(ObjBackend.sqldt.Rows(0)("item_id"))
 
 
         'Redirect to another page

@@ -2,7 +2,7 @@ Imports System.Web.UI.WebControls
 
 Public Class StockMonitoring
     Inherits System.Web.UI.Page
-    Dim j = New _Default()
+    Dim ObjBackend = New _Default()
 
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -15,7 +15,7 @@ Public Class StockMonitoring
 
         Dim searchText As String = Replace(txt_search.Text, "'", "''")
 
-        j.sqlSTR = "select CONCAT(item_name, ' ', catg_name) as 'Product Name', " _
+        ObjBackend.sqlSTR = "select CONCAT(item_name, ' ', catg_name) as 'Product Name', " _
                         & "CONCAT(sum(Item_qty), ' ', max(Item_Packaging)) as 'Quantity', " _
                         & "STRING_AGG(CONCAT('L: ',CASE WHEN left(TBL_Category_Item_File.Item_Description, 4) = 'WELVATRA' then '-' ELSE TBL_Category_Item_File.Item_Description  END, ' E: ', REPLACE(Format(TBL_Category_Item_File.Item_Exp_Date, 'MM/yyyy'), '01/2040', '-'), ' (', TBL_Stocks_Balances.Item_QTY, ')'), ', ') as 'Lot No.(s) & Exp. Date(s)' " _
                         & "from TBL_Category_Item_File " _
@@ -26,10 +26,10 @@ Public Class StockMonitoring
                         & " group by CONCAT(item_name, ' ', catg_name) " _
                         & " order by CONCAT(item_name, ' ', catg_name) "
 
-        j.ExecuteSQLQuery(j.sqlSTR)
+        ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
 
-        grdview.DataSource = j.sqlDT
+        grdview.DataSource = ObjBackend.sqlDT
 
         grdview.DataBind()
 
