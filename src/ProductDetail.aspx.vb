@@ -4,20 +4,20 @@ Public Class ProductDetail
 
     Private Shared prevPage As String = String.Empty
     Dim param As String
-    Dim param1 As String
-    Dim param2 As String
+    Dim param_brandId As String
+    Dim param_itemId As String
     Dim searched_text As String
 
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         param = Request.QueryString("param").ToString
-        ' The param query value must look like "categoryId?itemId". Without a "?", index 1 is out
+        ' The param query value must look like "brandId?itemId". Without a "?", index 1 is out
         ' of range and the page throws.
-        param1 = Split(param, "?")(0)
-        param2 = Split(param, "?")(1)
+        param_brandId = Split(param, "?")(0)
+        param_itemId = Split(param, "?")(1)
         Dim ProductName As String
 
-        ObjBackend.sqlstr = "select item_name from tbl_category_item_file where item_id = '" & SqlText(param2) & "'"
+        ObjBackend.sqlstr = "select item_name from tbl_category_item_file where item_id = '" & SqlText(param_itemId) & "'"
         ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
         ' Rows(0) throws when no item has this id.
@@ -37,7 +37,7 @@ Public Class ProductDetail
                    "max(Item_Retail_Price) as 'Retail Price', " & _
                    "max(item_govt_price) as 'Government Price' " &
                    "from TBL_Category_Item_File INNER JOIN TBL_Category_File on TBL_Category_File.Catg_ID = TBL_Category_Item_File.Catg_ID " & _
-                   "where TBL_Category_Item_File.Catg_ID = " & SqlNumber(param1) & " and Item_name = '" & SqlText(ProductName) & "' Group by Item_Name"
+                   "where TBL_Category_Item_File.Catg_ID = " & SqlNumber(param_brandId) & " and Item_name = '" & SqlText(ProductName) & "' Group by Item_Name"
 
         ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
@@ -80,9 +80,9 @@ Public Class ProductDetail
             ' An empty barcode is stored as "0", which hides the picture on the next load.
             txt_barcode.Text = "0"
         End If
-        ' Page_Load has already run on this postback, so param1 and the product name label are
+        ' Page_Load has already run on this postback, so param_brandId and the product name label are
         ' filled. Every row grouped on the page gets the same barcode.
-        ObjBackend.sqlSTR = "UPDATE TBL_CATEGORY_ITEM_FILE set Item_BarCode ='" & SqlText(txt_barcode.Text) & "' where Item_Name = '" & SqlText(lbl_productname.Text) & "' and Catg_ID =" & SqlNumber(param1)
+        ObjBackend.sqlSTR = "UPDATE TBL_CATEGORY_ITEM_FILE set Item_BarCode ='" & SqlText(txt_barcode.Text) & "' where Item_Name = '" & SqlText(lbl_productname.Text) & "' and Catg_ID =" & SqlNumber(param_brandId)
         ObjBackend.ExecuteSQLQuery(ObjBackend.sqlSTR)
 
         Session("ProductListing_Redirect") = True
