@@ -36,7 +36,7 @@ Public Class StockMonitoring
 
     End Sub
 
-    Private Sub GridView1_RowDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewRowEventArgs) Handles grdview.RowDataBound
+    Private Sub grdview_RowDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewRowEventArgs) Handles grdview.RowDataBound
         If e.Row.RowType = DataControlRowType.DataRow Then
             e.Row.Cells(2).Text = e.Row.Cells(2).Text.Replace(",", ",</br>")
         End If
