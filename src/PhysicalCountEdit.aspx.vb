@@ -109,7 +109,7 @@ Public Class PhysicalCountEdit
         If fileupload_productImg.HasFile Then
             Dim imageFolder As String = System.IO.Path.GetFullPath(Server.MapPath("/Product_Images/"))
             If Not imageFolder.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()) Then
-                imageFolder &= System.IO.Path.DirectorySeparatorChar.ToString()
+                imageFolder &= System.IO.Path.DirectorySeparatorChar
             End If
             Dim imagePath As String = System.IO.Path.GetFullPath(imageFolder & txt_barcode.Text & ".jpg")
             If imagePath.StartsWith(imageFolder, StringComparison.OrdinalIgnoreCase) Then

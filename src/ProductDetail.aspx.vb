@@ -105,11 +105,10 @@ Public Class ProductDetail
                     bitMap.Save(imagePath, System.Drawing.Imaging.ImageFormat.Jpeg)
                 End If
             Catch ex As Exception
-                Response.Write("Error occured: " & ex.Message.ToString())
+                Response.Write("Error occured: " & ex.Message)
                 ' The page shows the error instead of going back to the list
                 Return
             Finally
-                imagePath = String.Empty
                 If bitMap IsNot Nothing Then
                     bitMap.Dispose()
                 End If
